@@ -2,13 +2,6 @@
 ' throws NotImplementedException. It holds only the members that frmMain calls, and SaveImage
 ' draws the series' points as columns.
 
-Imports System.Collections.ObjectModel
-Imports System.ComponentModel
-Imports System.Drawing
-Imports System.Drawing.Imaging
-Imports System.IO
-Imports System.Windows.Forms
-
 Public Class Chart
     Inherits Control
     Implements ISupportInitialize
@@ -101,5 +94,5 @@ End Class
 
 Public Class DataPoint
     Public Property YValue As Double
-    Public Property Color As Color = Color.Blue
+    Public Property Color As Color
 End Class

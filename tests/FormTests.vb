@@ -1,5 +1,3 @@
-Imports tenNetworkMonitor.My
-
 Public Class FormTests
 
     ReadOnly Settings As MySettings = MySettings.Default
