@@ -212,7 +212,7 @@ Public Class frmMain
         '* Set latency value to the HIGHEST response value
         '***********************************************************************
 
-        If e.Reply.RoundtripTime > LastPingResponseTime Then
+        If e.Reply IsNot Nothing AndAlso e.Reply.RoundtripTime > LastPingResponseTime Then
             LastPingResponseTime = e.Reply.RoundtripTime
         End If
 
@@ -220,11 +220,11 @@ Public Class frmMain
         '* If the reply is a success, return a true
         '***********************************************************************
 
-        If e.Reply.Status = IPStatus.Success Then
+        If e.Reply IsNot Nothing AndAlso e.Reply.Status = IPStatus.Success Then
             PingSuccessfull = True
         Else
             '***********************************************************************
-            '* If the reply was ANY sort of failure, return a false
+            '* If there was no reply, or it was ANY sort of failure, return a false
             '***********************************************************************
             PingSuccessfull = False
         End If

@@ -86,10 +86,14 @@ Public Class FormTests
 
     <Fact>
     Public Sub ScanPassCountsErrorsAndSorts()
-        Using f = Open("127.0.0.1~Local~True" & vbLf & "300.1.1.1~Down~True", AddressOf AllScanned)
-            Dim Down = f.grdPing.Rows(0), Local = f.grdPing.Rows(1)
-            Assert.Equal({"300.1.1.1", "000001", "100.00 %", ""}, {Down.Cells(1).Value, Down.Cells(3).Value, Down.Cells(4).Value, Down.Cells(2).Value})
-            Assert.Equal(Color.LightPink, Down.Cells(3).Style.BackColor)
+        ' Mono's Ping has no IPv6, so ::1 completes with no reply at all.
+        Using f = Open("127.0.0.1~Local~True" & vbLf & "300.1.1.1~Down~True" & vbLf & "::1~No reply~True", AddressOf AllScanned)
+            Dim Local = f.grdPing.Rows(2)
+            Assert.Equal({"::1", "300.1.1.1"}, {f.grdPing.Rows(0), f.grdPing.Rows(1)}.Select(Function(r) CStr(r.Cells(1).Value)).OrderBy(Function(s) s.Length))
+            For Each Down In {f.grdPing.Rows(0), f.grdPing.Rows(1)}
+                Assert.Equal({"000001", "100.00 %", ""}, {Down.Cells(3).Value, Down.Cells(4).Value, Down.Cells(2).Value})
+                Assert.Equal(Color.LightPink, Down.Cells(3).Style.BackColor)
+            Next
             Assert.Equal({"127.0.0.1", "000000", "0"}, {Local.Cells(1).Value, Local.Cells(3).Value, Local.Cells(4).Value})
             Assert.True(Long.Parse(CStr(Local.Cells(2).Value)) >= 0)
             Assert.Same(Field(f, "BlankChart"), Local.Cells(5).Value)

@@ -46,7 +46,7 @@ Friend Module Harness
     ''' Shows the form on a device file of the given lines, so that its Load runs; prepare runs right
     ''' after. With stopWhen, the form's tmrStart then starts StartScanning, and the scan is ended by
     ''' clearing NetworkScanActive (and IsPaused) once stopWhen holds, checked by a timer while it runs
-    ''' and at the end of each pass, or after 30 s.
+    ''' and at the end of each pass, or after 30 s, when PingActive is cleared too.
     ''' </summary>
     Friend Function Open(deviceLines As String, Optional stopWhen As Func(Of frmMain, Boolean) = Nothing,
                          Optional prepare As Action(Of frmMain) = Nothing) As frmMain
@@ -60,6 +60,8 @@ Friend Module Harness
         Dim Check = Sub()
                         If Not Done AndAlso CBool(Field(f, "NetworkScanActive")) AndAlso (Now > Deadline OrElse stopWhen(f)) Then
                             SetField(f, "NetworkScanActive", False)
+                            ' A ping that never completes would hold the scan, and the test, for good.
+                            If Now > Deadline Then SetField(f, "PingActive", False)
                             SetField(f, "IsPaused", False)
                             Done = True
                         End If
