@@ -463,9 +463,13 @@ Public Class frmMain
             lblSearching.Text = "Pings = " & Format(TotalPingsToDate, "000000")
             grdPing.Refresh()
             Me.Refresh()
-            ' This blocks the UI thread for the whole interval, up to 600000 ms. Pause and close
-            ' requests are only seen after it returns.
-            Thread.Sleep(ScanFrequency)
+            ' The interval, up to 600000 ms, is waited out in 100 ms steps with DoEvents, so pause,
+            ' close and resize requests are serviced while it runs.
+            Dim Waited As Stopwatch = Stopwatch.StartNew()
+            Do While Waited.ElapsedMilliseconds < ScanFrequency AndAlso Not ShuttingDown
+                Thread.Sleep(100)
+                Application.DoEvents()
+            Loop
 
             If ShuttingDown Then
                 End

@@ -135,6 +135,25 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub FormIsServicedDuringTheWaitBetweenPasses()
+        Settings.ScanFrequency = 2
+        Dim PassEnded As Date = Date.MaxValue
+        Dim ServicedAfter As TimeSpan
+        Using f = Open("127.0.0.1~Local~True",
+                       Function(g)
+                           If g.lblSearching.Text <> "Pings = 000001" Then Return False
+                           If PassEnded = Date.MaxValue Then
+                               PassEnded = Now
+                               Return False
+                           End If
+                           ServicedAfter = Now - PassEnded
+                           Return True
+                       End Function)
+            Assert.InRange(ServicedAfter, TimeSpan.Zero, TimeSpan.FromSeconds(1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ComboChoiceSetsValueAndSavesIndex()
         Using f = Open("127.0.0.1~Local~True")
             f.cboPingTimeout.SelectedIndex = 3
