@@ -49,6 +49,7 @@ Public Class frmMain
             MsgBox("tenNetworkMonitor is already running." & vbCrLf & vbCrLf &
                    "This execution will terminate.", vbOKOnly, "tenNetworkMonitor")
             Application.Exit()
+            Exit Sub
         End If
 
         '***********************************************************************
@@ -527,6 +528,7 @@ Public Class frmMain
 
         If ShuttingDown Then
             ' When shutting down, Nothing is returned and placed in the image cell.
+            theBMP.Dispose()
             Return Nothing
         End If
 
@@ -574,6 +576,7 @@ Public Class frmMain
 
         chartErrors.SaveImage(ms, Imaging.ImageFormat.Bmp)
         theNewBmp = New Bitmap(ms)
+        theBMP.Dispose()
 
         Return theNewBmp
 
