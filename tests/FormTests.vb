@@ -88,9 +88,9 @@ Public Class FormTests
     Public Sub ScanPassCountsErrorsAndSorts()
         ' Mono's Ping has no IPv6, so ::1 completes with no reply at all.
         Using f = Open("127.0.0.1~Local~True" & vbLf & "300.1.1.1~Down~True" & vbLf & "::1~No reply~True", AddressOf AllScanned)
-            Dim Local = f.grdPing.Rows(2)
-            Assert.Equal({"::1", "300.1.1.1"}, {f.grdPing.Rows(0), f.grdPing.Rows(1)}.Select(Function(r) CStr(r.Cells(1).Value)).OrderBy(Function(s) s.Length))
-            For Each Down In {f.grdPing.Rows(0), f.grdPing.Rows(1)}
+            Dim Failed = {f.grdPing.Rows(0), f.grdPing.Rows(1)}, Local = f.grdPing.Rows(2)
+            Assert.Equal({"::1", "300.1.1.1"}, Failed.Select(Function(r) CStr(r.Cells(1).Value)).OrderBy(Function(s) s.Length))
+            For Each Down In Failed
                 Assert.Equal({"000001", "100.00 %", ""}, {Down.Cells(3).Value, Down.Cells(4).Value, Down.Cells(2).Value})
                 Assert.Equal(Color.LightPink, Down.Cells(3).Style.BackColor)
             Next
