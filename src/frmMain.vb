@@ -21,7 +21,6 @@ Public Class frmMain
     ''' that BuildChart draws.
     ''' </summary>
     Dim ErrorData As New Dictionary(Of String, List(Of Int16))
-    Dim NullList As List(Of Int16)
     Dim IsPaused As Boolean = False
     Dim ScanFrequency As Integer
     Dim NumberOfRetries As Integer
@@ -312,7 +311,7 @@ Public Class frmMain
 
         For Each DevicesByIp As KeyValuePair(Of String, String()) In Devices
             sData = New String(4) {}
-            If DevicesByIp.Value(3).ToString.ToUpper.Trim = "TRUE" Then
+            If DevicesByIp.Value(3).ToUpper.Trim = "TRUE" Then
                 sData(0) = DevicesByIp.Value(2)
                 sData(1) = DevicesByIp.Value(1)
                 ' Column 2 is headed "ms". It starts with the placeholder MAC text and is
@@ -324,8 +323,7 @@ Public Class frmMain
                 sData(3) = "000000"
                 sData(4) = "NA"
                 grdPing.Rows.Add(sData)
-                NullList = New List(Of Int16)
-                ErrorData.Add(DevicesByIp.Value(1), NullList)
+                ErrorData.Add(DevicesByIp.Value(1), New List(Of Int16))
             End If
         Next
 
@@ -384,7 +382,6 @@ Public Class frmMain
 
                 If Results Then
 
-                    ErrorInfo = New List(Of Int16)
                     ErrorInfo = ErrorData(row.Cells(1).Value.ToString)
                     ' History entries encode the minute of the hour. A success is stored as minute
                     ' + 100 (100..159) and a failure as -(minute + 100) (-100..-159). For example,
@@ -415,7 +412,6 @@ Public Class frmMain
 
                 Else
 
-                    ErrorInfo = New List(Of Int16)
                     ErrorInfo = ErrorData(row.Cells(1).Value.ToString)
                     ErrorInfo.Add(0 - DateAndTime.Now.Minute - 100)
                     If ErrorInfo.Count > 10000 Then ErrorInfo.RemoveAt(0)
